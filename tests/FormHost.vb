@@ -1,0 +1,57 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Test helper: each test gets a fresh domains.MDB, made from src/domains.sql in a folder of its
+''' own that becomes the working directory, and a shown Form1 working on it.
+''' </summary>
+Friend Module FormHost
+
+    Function OpenForm(Optional ByVal sql As String = "") As Form1
+        Dim schema As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "domains.sql"))
+        Environment.CurrentDirectory = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        Execute(schema & sql)
+        Dim form As New Form1
+        form.Show()
+        Application.DoEvents()
+        Return form
+    End Function
+
+    Sub Execute(ByVal sql As String)
+        Using connection As New SqliteConnection("Data Source=domains.MDB")
+            connection.Open()
+            Using command As New SqliteCommand(sql, connection)
+                command.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Function Query(ByVal sql As String) As String
+        Using connection As New SqliteConnection("Data Source=domains.MDB")
+            connection.Open()
+            Using command As New SqliteCommand(sql, connection)
+                Return Convert.ToString(command.ExecuteScalar())
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>The texts of a list's rows, one row a line, its cells joined by spaces.</summary>
+    Function Rows(ByVal list As ListView) As String
+        Dim text As String = ""
+        For Each item As ListViewItem In list.Items
+            Dim cells As New List(Of String)
+            For Each cell As ListViewItem.ListViewSubItem In item.SubItems
+                cells.Add(cell.Text)
+            Next
+            text &= String.Join(" ", cells) & vbLf
+        Next
+        Return text
+    End Function
+
+    Sub SelectRows(ByVal list As ListView, ByVal ParamArray names() As String)
+        For Each item As ListViewItem In list.Items
+            item.Selected = Array.IndexOf(names, item.Text) >= 0
+        Next
+        Application.DoEvents()
+    End Sub
+
+End Module
