@@ -259,7 +259,7 @@ Public Class Form1
                 connection.Open()
 
                 Try
-                    command.CommandText = "UPDATE tdomains SET status='not shown' where tdomain=?"
+                    command.CommandText = "UPDATE tdomains SET status='avalible' where tdomain=?"
                     command.Parameters.AddWithValue("?", domain)
                     command.ExecuteNonQuery()
                 Catch err As Exception
@@ -275,7 +275,7 @@ Public Class Form1
                 connection.Open()
 
                 Try
-                    command.CommandText = "UPDATE tdomains SET status='not shown' WHERE tdomain=?"
+                    command.CommandText = "UPDATE tdomains SET status='taken' WHERE tdomain=?"
                     command.Parameters.AddWithValue("?", domain)
                     command.ExecuteNonQuery()
                 Catch err As Exception

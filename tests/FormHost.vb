@@ -54,4 +54,14 @@ Friend Module FormHost
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Runs the form's messages, its timer among them, until the condition holds.</summary>
+    Sub WaitFor(ByVal condition As Func(Of Boolean))
+        Dim deadline As Date = Date.Now.AddSeconds(30)
+        Do Until condition()
+            Assert.True(Date.Now < deadline, "timed out")
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
 End Module
