@@ -5,8 +5,13 @@ Imports Mono.Data.Sqlite
 
 Namespace Global.System.Data.OleDb
 
+    ''' <summary>
+    ''' As in OleDb, closing the connection also closes the readers opened on it, so that their
+    ''' commands can be used again.
+    ''' </summary>
     Friend Class OleDbConnection
         Friend ReadOnly Sqlite As SqliteConnection
+        Friend ReadOnly Readers As New Collections.Generic.List(Of SqliteDataReader)
 
         Public Sub New(ByVal connectionString As String)
             Sqlite = New SqliteConnection(connectionString)
@@ -17,6 +22,10 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Public Sub Close()
+            For Each reader As SqliteDataReader In Readers
+                reader.Close()
+            Next
+            Readers.Clear()
             Sqlite.Close()
         End Sub
     End Class
@@ -54,7 +63,9 @@ Namespace Global.System.Data.OleDb
         End Property
 
         Public Function ExecuteReader() As OleDbDataReader
-            Return New OleDbDataReader(Sqlite.ExecuteReader())
+            Dim reader As SqliteDataReader = Sqlite.ExecuteReader()
+            dbConnection.Readers.Add(reader)
+            Return New OleDbDataReader(reader)
         End Function
 
         Public Function ExecuteNonQuery() As Integer
