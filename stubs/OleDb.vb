@@ -11,7 +11,7 @@ Namespace Global.System.Data.OleDb
     ''' </summary>
     Friend Class OleDbConnection
         Friend ReadOnly Sqlite As SqliteConnection
-        Friend ReadOnly Readers As New Collections.Generic.List(Of SqliteDataReader)
+        Friend ReadOnly Readers As New List(Of SqliteDataReader)
 
         Public Sub New(ByVal connectionString As String)
             Sqlite = New SqliteConnection(connectionString)

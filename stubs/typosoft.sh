@@ -19,10 +19,13 @@ pids=()
 trap 'kill "${pids[@]}" 2>/dev/null || true' EXIT
 
 if [ -z "${DISPLAY:-}" ]; then
-    Xvfb :99 -screen 0 1024x768x24 -nolisten tcp >/dev/null 2>&1 &
+    # Xvfb takes a free display and writes its number once it is ready.
+    ready=$(mktemp -u)
+    mkfifo "$ready"
+    Xvfb -displayfd 3 -screen 0 1024x768x24 -nolisten tcp 3>"$ready" >/dev/null 2>&1 &
     pids+=($!)
-    export DISPLAY=:99
-    for _ in $(seq 50); do [ -e /tmp/.X11-unix/X99 ] && break; sleep 0.1; done
+    read -r display <"$ready"
+    export DISPLAY=":$display"
 fi
 
 dotnet build "$root/stubs/StandInServers" -v q -nologo -clp:ErrorsOnly

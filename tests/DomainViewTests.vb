@@ -4,13 +4,13 @@
 ''' </summary>
 Public Class DomainViewTests
 
-    Private Const Originals As String =
-        "INSERT INTO domains VALUES ('new.com','taken',1,'0');" &
-        "INSERT INTO domains VALUES ('old.com','avalible',2,'0');" &
-        "INSERT INTO tdomains VALUES ('ne.com','avalible','0','new.com','0003');" &
-        "INSERT INTO tdomains VALUES ('ew.com','avalible','0','new.com','0001');" &
-        "INSERT INTO tdomains VALUES ('nw.com','taken','0','new.com','0002');" &
-        "INSERT INTO tdomains VALUES ('od.com','avalible','0','old.com','0001');"
+    Private ReadOnly Originals() As String = {
+        "domains|new.com|taken|1|0",
+        "domains|old.com|avalible|2|0",
+        "tdomains|ne.com|avalible|0|new.com|0003",
+        "tdomains|ew.com|avalible|0|new.com|0001",
+        "tdomains|nw.com|taken|0|new.com|0002",
+        "tdomains|od.com|avalible|0|old.com|0001"}
 
     <Fact>
     Public Sub LoadShowsTheNewOriginalsWithTheirAvailableTypoCounts()
@@ -29,8 +29,8 @@ Public Class DomainViewTests
             Assert.Equal("new.com 2/3,shop.com 0/4,book.com 0/4", String.Join(",",
                 From item As ListViewItem In form.ListView1.Items Select item.Text & " " & item.SubItems(3).Text))
             Assert.Equal("hop.com 0001,sop.com 0002,shp.com 0003,sho.com 0004",
-                Query("SELECT group_concat(tdomain || ' ' || variation, ',') FROM tdomains WHERE org='shop.com'"))
-            Assert.Equal("0", Query("SELECT count(*) FROM domains WHERE domain='ab.co'"))
+                Query("SELECT group_concat(tdomain || ' ' || variation, ',') FROM tdomains WHERE org=?", "shop.com"))
+            Assert.Equal("0", Query("SELECT count(*) FROM domains WHERE domain=?", "ab.co"))
         End Using
     End Sub
 

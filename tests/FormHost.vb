@@ -6,29 +6,27 @@
 ''' </summary>
 Friend Module FormHost
 
-    Function OpenForm(Optional ByVal sql As String = "") As Form1
-        Dim schema As String = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "domains.sql"))
+    ''' <summary>Each row is its table's name and the values of its columns, split by "|".</summary>
+    Function OpenForm(ByVal ParamArray rows() As String) As Form1
         Environment.CurrentDirectory = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
-        Execute(schema & sql)
+        Query(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "domains.sql")))
+        For Each row As String In rows
+            Dim values() As String = row.Split("|"c)
+            Query("INSERT INTO " & values(0) & " VALUES (" & String.Join(",", Enumerable.Repeat("?", values.Length - 1)) & ")", values.Skip(1).ToArray())
+        Next
         Dim form As New Form1
         form.Show()
         Application.DoEvents()
         Return form
     End Function
 
-    Sub Execute(ByVal sql As String)
+    Function Query(ByVal sql As String, ByVal ParamArray values() As Object) As String
         Using connection As New SqliteConnection("Data Source=domains.MDB")
             connection.Open()
             Using command As New SqliteCommand(sql, connection)
-                command.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Function Query(ByVal sql As String) As String
-        Using connection As New SqliteConnection("Data Source=domains.MDB")
-            connection.Open()
-            Using command As New SqliteCommand(sql, connection)
+                For Each value As Object In values
+                    command.Parameters.Add(New SqliteParameter() With {.Value = value})
+                Next
                 Return Convert.ToString(command.ExecuteScalar())
             End Using
         End Using

@@ -4,12 +4,12 @@
 ''' </summary>
 Public Class LookupTests
 
-    Private Const Shop As String =
-        "INSERT INTO domains VALUES ('shop.com','taken',1,'0');" &
-        "INSERT INTO tdomains VALUES ('hop.com','not known','0','shop.com','0001');" &
-        "INSERT INTO tdomains VALUES ('sop.com','not known','0','shop.com','0002');" &
-        "INSERT INTO tdomains VALUES ('shp.com','not known','0','shop.com','0003');" &
-        "INSERT INTO tdomains VALUES ('sho.com','not known','0','shop.com','0004');"
+    Private ReadOnly Shop() As String = {
+        "domains|shop.com|taken|1|0",
+        "tdomains|hop.com|not known|0|shop.com|0001",
+        "tdomains|sop.com|not known|0|shop.com|0002",
+        "tdomains|shp.com|not known|0|shop.com|0003",
+        "tdomains|sho.com|not known|0|shop.com|0004"}
 
     <Fact>
     Public Sub AddStoresTakenForARegisteredNameAndAvalibleForAFreeOne()

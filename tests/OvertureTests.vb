@@ -4,11 +4,11 @@
 ''' </summary>
 Public Class OvertureTests
 
-    Private Const Originals As String =
-        "INSERT INTO domains VALUES ('shop.com','taken',1,'0');" &
-        "INSERT INTO domains VALUES ('freename.com','avalible',1,'0');" &
-        "INSERT INTO tdomains VALUES ('sop.com','avalible','0','shop.com','0002');" &
-        "INSERT INTO tdomains VALUES ('shp.com','avalible','0','shop.com','0003');"
+    Private ReadOnly Originals() As String = {
+        "domains|shop.com|taken|1|0",
+        "domains|freename.com|avalible|1|0",
+        "tdomains|sop.com|avalible|0|shop.com|0002",
+        "tdomains|shp.com|avalible|0|shop.com|0003"}
 
     <Fact>
     Public Sub OvertureCheckOnOriginalsStoresTheirSearchCounts()
