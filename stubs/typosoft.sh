@@ -25,6 +25,7 @@ if [ -z "${DISPLAY:-}" ]; then
     Xvfb -displayfd 3 -screen 0 1024x768x24 -nolisten tcp 3>"$ready" >/dev/null 2>&1 &
     pids+=($!)
     read -r display <"$ready"
+    rm "$ready"
     export DISPLAY=":$display"
 fi
 
