@@ -148,6 +148,7 @@ Public Class Form1
     ''' </summary>
     Public Function GetPageHTML(ByVal URL As String, Optional ByVal TimeoutSeconds As Integer = 10) As String
         ' Fetch the html from overture.com that gives us the Monthly searches
+        Dim wresp As WebResponse = Nothing
         Try
 
 
@@ -156,7 +157,7 @@ Public Class Form1
             ' Timeout is each second * 1000
             wreq.Timeout = TimeoutSeconds * 1000
             ' Send the request
-            Dim wresp As WebResponse = wreq.GetResponse
+            wresp = wreq.GetResponse
             ' Create a stream and read
             Dim sr As System.IO.StreamReader _
                   = New System.IO.StreamReader _
@@ -165,15 +166,16 @@ Public Class Form1
                 )
             ' Save the stream to a var
             Dim htmlstring = sr.ReadToEnd
-            ' Close the wresp object to preven memory leaks
-            If Not wresp Is Nothing Then
-                wresp.Close()
-            End If
             ' Return the html string
             Return htmlstring
         Catch ex As Exception
             ' Mast be a timeout error or something if reach here.
             Return ""
+        Finally
+            ' Close the wresp object to preven memory leaks, after a failed read too
+            If Not wresp Is Nothing Then
+                wresp.Close()
+            End If
         End Try
     End Function
     ''' <summary>
@@ -245,11 +247,12 @@ Public Class Form1
                     status = "1"
                 End If
 
-                tcpClient.Close()
             Catch err As Exception
                 ' The exception is only logged, and status keeps CheckUrl's value, so the branches
                 ' below still act on it.
                 Console.Write(err.ToString)
+            Finally
+                tcpClient.Close()
             End Try
 
 
@@ -314,8 +317,10 @@ Public Class Form1
     Private Function FetchFromQue() As String
         ' Function for the Whois thread that fetches the first item from the "to" list
         Dim domain As String
-        ' Workers take and remove item 0 under this lock, so two threads never get the same entry.
+        ' A worker hands the call to the UI thread, which alone reads and changes the worklist, so
+        ' two threads never get the same entry and no add from the menus is lost.
         ' An empty worklist returns "", which WhoisThread treats as nothing to do.
+        If InvokeRequired Then Return Invoke(New Func(Of String)(AddressOf FetchFromQue))
         SyncLock ListView3
             If ListView3.Items.Count > 0 Then
                 domain = ListView3.Items(0).Text.ToString
@@ -329,7 +334,7 @@ Public Class Form1
 
     ''' <summary>
     ''' Returns "0" when the reply has "No match" after its first character, and "1" for any other
-    ''' reply. It returns Nothing if connecting or reading throws before check is set.
+    ''' reply. It returns "47", the error status of WhoisThread, if connecting or reading throws.
     ''' </summary>
     Private Function CheckUrl(ByVal url As String) As String
         ' Check whois to see if the domain is regged or not 
@@ -371,9 +376,10 @@ Public Class Form1
             End If
 
 
-            tcpClient.Close()
         Catch err As Exception
-
+            check = "47"
+        Finally
+            tcpClient.Close()
         End Try
         Return check
 
@@ -763,16 +769,17 @@ Public Class Form1
         ' Split the domain in a array whit the first element containing the hostname
         Dim domainpair() As String = domain.Split(".")
 
-        ' Save the hostname and topleveldomain in different vars
+        ' Save the hostname and the suffix from its first dot on, ".co.uk" of "shop.co.uk" and ""
+        ' of a name without a dot, in different vars
         alteredhost = domainpair(0)
-        tld = domainpair(1)
+        tld = domain.Substring(alteredhost.Length)
 
         ' Loops thru the host and remove one char    
         For counter = 0 To alteredhost.Length - 1
             host = alteredhost.Remove(counter, 1)
             ' A host with a doubled letter yields the same typo twice; "book.com" gives "bok.com"
             ' at 0002 and 0003. Both inserts are attempted, and a rejected one is only logged.
-            InsertTypo(host & "." & tld, domain, t)
+            InsertTypo(host & tld, domain, t)
             t = t + 1
         Next
 
@@ -806,14 +813,16 @@ Public Class Form1
     End Sub
     Private Sub AddDomainToDatabase(ByVal domain As String)
         Dim sSQL As String
-        ' The lookup runs on the calling thread, so the form waits for it. Any result other than
-        ' "1", including Nothing from a failed lookup, is stored as "avalible".
+        ' The lookup runs on the calling thread, so the form waits for it. A failed lookup is
+        ' stored as "error", any other result than "1" as "avalible".
         Dim status As String = CheckUrl(domain)
 
         ' Set the avalibility variable
         If status = "1" Then
             status = "taken"
 
+        ElseIf status = "47" Then
+            status = "error"
         Else
             status = "avalible"
         End If

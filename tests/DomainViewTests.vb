@@ -35,6 +35,20 @@ Public Class DomainViewTests
     End Sub
 
     <Fact>
+    Public Sub AddKeepsAWholeSuffixAndGoesOnPastANameWithoutADot()
+        Using form As Form1 = OpenForm()
+            form.TextBox1.Text = "shop.co.uk" & vbLf & "server" & vbLf & "book.com"
+            form.Button1.PerformClick()
+
+            Assert.Equal("hop.co.uk,sop.co.uk,shp.co.uk,sho.co.uk",
+                Query("SELECT group_concat(tdomain) FROM tdomains WHERE org=?", "shop.co.uk"))
+            Assert.Equal("erver,srver,sever,serer,servr,serve",
+                Query("SELECT group_concat(tdomain) FROM tdomains WHERE org=?", "server"))
+            Assert.Equal("shop.co.uk,server,book.com", Query("SELECT group_concat(domain) FROM domains"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SelectingAnOriginalListsItsTyposInVariationOrder()
         Using form As Form1 = OpenForm(Originals)
             SelectRows(form.ListView1, "new.com")

@@ -14,6 +14,8 @@ Friend Module FormHost
             Dim values() As String = row.Split("|"c)
             Query("INSERT INTO " & values(0) & " VALUES (" & String.Join(",", Enumerable.Repeat("?", values.Length - 1)) & ")", values.Skip(1).ToArray())
         Next
+        ' As under a debugger on Windows, a control touched from a thread other than its own throws.
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim form As New Form1
         form.Show()
         Application.DoEvents()
@@ -60,6 +62,21 @@ Friend Module FormHost
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         Loop
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action while whois.internic.net points at 127.0.0.2, where nothing answers, as when
+    ''' the whois server cannot be reached. The /etc/hosts changed is the one stubs/typosoft.sh
+    ''' mounts for the tests.
+    ''' </summary>
+    Sub WithoutWhois(ByVal action As Action)
+        Dim hosts As String = File.ReadAllText("/etc/hosts")
+        File.WriteAllText("/etc/hosts", hosts.Replace("127.0.0.1 whois.internic.net", "127.0.0.2 whois.internic.net"))
+        Try
+            action()
+        Finally
+            File.WriteAllText("/etc/hosts", hosts)
+        End Try
     End Sub
 
 End Module

@@ -54,4 +54,19 @@ Public Class LookupTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AddAndLookupStoreErrorWhenTheWhoisServerCannotBeReached()
+        Using form As Form1 = OpenForm(Shop)
+            WithoutWhois(Sub()
+                             form.TextBox1.Text = "freename.com"
+                             form.Button1.PerformClick()
+                             SelectRows(form.ListView1, "shop.com")
+                             form.MenuItem2.PerformClick()
+                             WaitFor(Function() form.ListView3.Items.Count = 0 AndAlso form.StatusBar1.Panels(1).Text = "0 threads running.")
+                         End Sub)
+            Assert.Equal("freename.com error,shop.com taken", Query("SELECT group_concat(domain || ' ' || status, ',') FROM (SELECT * FROM domains ORDER BY domain)"))
+            Assert.Equal("error", Query("SELECT group_concat(DISTINCT status) FROM tdomains WHERE org=?", "shop.com"))
+        End Using
+    End Sub
+
 End Class
