@@ -68,7 +68,7 @@ Public Class Form1
 
 
             ' Read each row and look for the tables
-            ListView2.Sorting = 0
+            ListView2.Sorting = SortOrder.None
             ListView2.BeginUpdate()
             Do While myrecord.Read()
                 If myrecord.GetString(0) = "domains" Then
@@ -910,7 +910,7 @@ Public Class Form1
             ' is restored afterwards, so the view is sorted once at the end.
             s = ListView1.Sorting
             ' Read each row and write the details to the ListView
-            ListView1.Sorting = 0
+            ListView1.Sorting = SortOrder.None
             Do While myrecord.Read()
                 ' A DBNull in domain, status or overture cannot convert to String. The exception
                 ' ends the loop, leaving the rows read so far and sorting still off.
@@ -945,7 +945,7 @@ Public Class Form1
             Dim myrecord As OleDbDataReader = command.ExecuteReader()
 
             ' Read each row and write the details to the ListView
-            ListView2.Sorting = 0
+            ListView2.Sorting = SortOrder.None
             ' Sorting is off, so rows keep the variation order from the query. BeginUpdate and
             ' EndUpdate hold repainting until all rows are in.
             ListView2.BeginUpdate()
@@ -1167,13 +1167,13 @@ Public Class Form1
 
             Try
                 ' Start thread1
-                If thread1.ThreadState = 8 Then
+                If thread1.ThreadState = ThreadState.Unstarted Then
                     thread1.Start()
                 End If
-                ' 16 is Stopped. A finished Thread cannot be restarted, so a new object is created
-                ' for the next worklist item. Each run of WhoisThread handles one name, so each
-                ' field takes at most one new name per 500 ms tick.
-                If thread1.ThreadState = 16 Then
+                ' A finished Thread cannot be restarted, so a new object is created for the next
+                ' worklist item. Each run of WhoisThread handles one name, so each field takes at most
+                ' one new name per 500 ms tick.
+                If thread1.ThreadState = ThreadState.Stopped Then
                     thread1 = New Thread(AddressOf WhoisThread)
 
                     ' The typo list is refreshed each time thread1 is renewed, so partial results
@@ -1197,73 +1197,73 @@ Public Class Form1
                 End If
 
                 ' Start thread2
-                If thread2.ThreadState = 8 Then
+                If thread2.ThreadState = ThreadState.Unstarted Then
                     thread2.Start()
                 End If
-                If thread2.ThreadState = 16 Then
+                If thread2.ThreadState = ThreadState.Stopped Then
                     thread2 = New Thread(AddressOf WhoisThread)
                     thread2.Start()
                 End If
 
                 ' Start thread3
-                If thread3.ThreadState = 8 Then
+                If thread3.ThreadState = ThreadState.Unstarted Then
                     thread3.Start()
                 End If
-                If thread3.ThreadState = 16 Then
+                If thread3.ThreadState = ThreadState.Stopped Then
                     thread3 = New Thread(AddressOf WhoisThread)
                     thread3.Start()
                 End If
 
                 ' Start thread4
-                If thread4.ThreadState = 8 Then
+                If thread4.ThreadState = ThreadState.Unstarted Then
                     thread4.Start()
                 End If
-                If thread4.ThreadState = 16 Then
+                If thread4.ThreadState = ThreadState.Stopped Then
                     thread4 = New Thread(AddressOf WhoisThread)
                     thread4.Start()
                 End If
 
                 ' Start thread5
-                If thread5.ThreadState = 8 Then
+                If thread5.ThreadState = ThreadState.Unstarted Then
                     thread5.Start()
                 End If
-                If thread5.ThreadState = 16 Then
+                If thread5.ThreadState = ThreadState.Stopped Then
                     thread5 = New Thread(AddressOf WhoisThread)
                     thread5.Start()
                 End If
 
                 ' Start thread6
-                If thread6.ThreadState = 8 Then
+                If thread6.ThreadState = ThreadState.Unstarted Then
                     thread6.Start()
                 End If
-                If thread6.ThreadState = 16 Then
+                If thread6.ThreadState = ThreadState.Stopped Then
                     thread6 = New Thread(AddressOf WhoisThread)
                     thread6.Start()
                 End If
 
                 ' Start thread7
-                If thread7.ThreadState = 8 Then
+                If thread7.ThreadState = ThreadState.Unstarted Then
                     thread7.Start()
                 End If
-                If thread7.ThreadState = 16 Then
+                If thread7.ThreadState = ThreadState.Stopped Then
                     thread7 = New Thread(AddressOf WhoisThread)
                     thread7.Start()
                 End If
 
                 ' Start thread8
-                If thread8.ThreadState = 8 Then
+                If thread8.ThreadState = ThreadState.Unstarted Then
                     thread8.Start()
                 End If
-                If thread8.ThreadState = 16 Then
+                If thread8.ThreadState = ThreadState.Stopped Then
                     thread8 = New Thread(AddressOf WhoisThread)
                     thread8.Start()
                 End If
 
                 ' Start thread9
-                If thread9.ThreadState = 8 Then
+                If thread9.ThreadState = ThreadState.Unstarted Then
                     thread9.Start()
                 End If
-                If thread9.ThreadState = 16 Then
+                If thread9.ThreadState = ThreadState.Stopped Then
                     thread9 = New Thread(AddressOf WhoisThread)
                     thread9.Start()
                 End If
@@ -1278,16 +1278,16 @@ Public Class Form1
         End If
 
         ' Count the number of threads running
-        If thread1.ThreadState = 8 Or thread1.ThreadState = 16 Then ThreadCount = ThreadCount - 1
-        If thread2.ThreadState = 8 Or thread2.ThreadState = 16 Then ThreadCount = ThreadCount - 1
-        If thread3.ThreadState = 8 Or thread3.ThreadState = 16 Then ThreadCount = ThreadCount - 1
-        If thread4.ThreadState = 8 Or thread4.ThreadState = 16 Then ThreadCount = ThreadCount - 1
-        If thread5.ThreadState = 8 Or thread5.ThreadState = 16 Then ThreadCount = ThreadCount - 1
-        If thread6.ThreadState = 8 Or thread6.ThreadState = 16 Then ThreadCount = ThreadCount - 1
-        If thread7.ThreadState = 8 Or thread7.ThreadState = 16 Then ThreadCount = ThreadCount - 1
-        If thread8.ThreadState = 8 Or thread8.ThreadState = 16 Then ThreadCount = ThreadCount - 1
-        If thread9.ThreadState = 8 Or thread9.ThreadState = 16 Then ThreadCount = ThreadCount - 1
-        If thread0.ThreadState = 8 Or thread0.ThreadState = 16 Then ThreadCount = ThreadCount - 1
+        If thread1.ThreadState = ThreadState.Unstarted Or thread1.ThreadState = ThreadState.Stopped Then ThreadCount = ThreadCount - 1
+        If thread2.ThreadState = ThreadState.Unstarted Or thread2.ThreadState = ThreadState.Stopped Then ThreadCount = ThreadCount - 1
+        If thread3.ThreadState = ThreadState.Unstarted Or thread3.ThreadState = ThreadState.Stopped Then ThreadCount = ThreadCount - 1
+        If thread4.ThreadState = ThreadState.Unstarted Or thread4.ThreadState = ThreadState.Stopped Then ThreadCount = ThreadCount - 1
+        If thread5.ThreadState = ThreadState.Unstarted Or thread5.ThreadState = ThreadState.Stopped Then ThreadCount = ThreadCount - 1
+        If thread6.ThreadState = ThreadState.Unstarted Or thread6.ThreadState = ThreadState.Stopped Then ThreadCount = ThreadCount - 1
+        If thread7.ThreadState = ThreadState.Unstarted Or thread7.ThreadState = ThreadState.Stopped Then ThreadCount = ThreadCount - 1
+        If thread8.ThreadState = ThreadState.Unstarted Or thread8.ThreadState = ThreadState.Stopped Then ThreadCount = ThreadCount - 1
+        If thread9.ThreadState = ThreadState.Unstarted Or thread9.ThreadState = ThreadState.Stopped Then ThreadCount = ThreadCount - 1
+        If thread0.ThreadState = ThreadState.Unstarted Or thread0.ThreadState = ThreadState.Stopped Then ThreadCount = ThreadCount - 1
 
         ' previousque holds the previous tick's count, so the refresh runs once, on the tick where
         ' the count drops from above zero to zero. Example: ticks counting 3, 1, 0, 0 refresh only
