@@ -767,19 +767,19 @@ Public Class Form1
         t = 1
 
         ' Split the domain in a array whit the first element containing the hostname
-        Dim domainpair() As String = domain.Split(".")
+        Dim domainparts() As String = domain.Split(".")
 
         ' Save the hostname and the suffix from its first dot on, ".co.uk" of "shop.co.uk" and ""
         ' of a name without a dot, in different vars
-        alteredhost = domainpair(0)
-        tld = domain.Substring(alteredhost.Length)
+        host = domainparts(0)
+        tld = domain.Substring(host.Length)
 
         ' Loops thru the host and remove one char    
-        For counter = 0 To alteredhost.Length - 1
-            host = alteredhost.Remove(counter, 1)
+        For counter = 0 To host.Length - 1
+            alteredhost = host.Remove(counter, 1)
             ' A host with a doubled letter yields the same typo twice; "book.com" gives "bok.com"
             ' at 0002 and 0003. Both inserts are attempted, and a rejected one is only logged.
-            InsertTypo(host & tld, domain, t)
+            InsertTypo(alteredhost & tld, domain, t)
             t = t + 1
         Next
 
@@ -1025,7 +1025,7 @@ Public Class Form1
     ''' <summary>
     ''' The fourth column shows the variation value that UpdateTDomainview passes in.
     ''' </summary>
-    Private Sub InsertIntoTDomainView(ByVal domain As String, ByVal status As String, ByVal overture As String, ByVal lastcheck As String)
+    Private Sub InsertIntoTDomainView(ByVal domain As String, ByVal status As String, ByVal overture As String, ByVal variation As String)
         ' Insert the typos into the TypoView
 
         ' Add the typo to the listview 
@@ -1034,7 +1034,7 @@ Public Class Form1
         ' add the substitems that the extra objjects needs
         ListView2.Items(ListView2.Items.Count - 1).SubItems.Add(status)
         ListView2.Items(ListView2.Items.Count - 1).SubItems.Add(overture)
-        ListView2.Items(ListView2.Items.Count - 1).SubItems.Add(lastcheck)
+        ListView2.Items(ListView2.Items.Count - 1).SubItems.Add(variation)
 
     End Sub
     ''' <summary>
@@ -1044,14 +1044,14 @@ Public Class Form1
     Private Sub ListView1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.SelectedIndexChanged
         ' Update the typodomains
         Dim count As Integer
-        Dim selecteddomain As ListView.SelectedListViewItemCollection
+        Dim selecteddomains As ListView.SelectedListViewItemCollection
         Dim domain As String
 
-        selecteddomain = ListView1.SelectedItems
-        count = selecteddomain.Count
+        selecteddomains = ListView1.SelectedItems
+        count = selecteddomains.Count
 
         If count > 0 Then
-            domain = selecteddomain(0).Text
+            domain = selecteddomains(0).Text
 
             UpdateTDomainview(domain)
 
@@ -1152,7 +1152,7 @@ Public Class Form1
     ''' WhoisThread. All of them stay Unstarted until the timer starts them.
     ''' </summary>
     Dim thread2, thread1, thread3, thread4, thread5, thread6, thread7, thread8, thread9, thread0 As New Thread(AddressOf WhoisThread)
-    Dim previousque As Integer
+    Dim previousThreadCount As Integer
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
         ' The count starts at the number of thread fields and loses one for each that is Unstarted
@@ -1181,14 +1181,14 @@ Public Class Form1
                     thread1.Start()
                     ' Update the typodomains
                     Dim count As Integer
-                    Dim selecteddomain As ListView.SelectedListViewItemCollection
+                    Dim selecteddomains As ListView.SelectedListViewItemCollection
                     Dim domain As String
 
-                    selecteddomain = ListView1.SelectedItems
-                    count = selecteddomain.Count
+                    selecteddomains = ListView1.SelectedItems
+                    count = selecteddomains.Count
 
                     If count > 0 Then
-                        domain = selecteddomain(0).Text
+                        domain = selecteddomains(0).Text
 
                         UpdateTDomainview(domain)
 
@@ -1289,21 +1289,21 @@ Public Class Form1
         If thread9.ThreadState = ThreadState.Unstarted Or thread9.ThreadState = ThreadState.Stopped Then ThreadCount = ThreadCount - 1
         If thread0.ThreadState = ThreadState.Unstarted Or thread0.ThreadState = ThreadState.Stopped Then ThreadCount = ThreadCount - 1
 
-        ' previousque holds the previous tick's count, so the refresh runs once, on the tick where
-        ' the count drops from above zero to zero. Example: ticks counting 3, 1, 0, 0 refresh only
-        ' on the first 0.
-        If previousque > 0 And ThreadCount = 0 Then
+        ' previousThreadCount holds the previous tick's count, so the refresh runs once, on the tick
+        ' where the count drops from above zero to zero. Example: ticks counting 3, 1, 0, 0 refresh
+        ' only on the first 0.
+        If previousThreadCount > 0 And ThreadCount = 0 Then
             ' All threads are done
-            previousque = 0
+            previousThreadCount = 0
             Dim count As Integer
-            Dim selecteddomain As ListView.SelectedListViewItemCollection
+            Dim selecteddomains As ListView.SelectedListViewItemCollection
             Dim domain As String
 
-            selecteddomain = ListView1.SelectedItems
-            count = selecteddomain.Count
+            selecteddomains = ListView1.SelectedItems
+            count = selecteddomains.Count
 
             If count > 0 Then
-                domain = selecteddomain(0).Text
+                domain = selecteddomains(0).Text
 
                 UpdateTDomainview(domain)
 
@@ -1311,7 +1311,7 @@ Public Class Form1
             End If
             UpdateDomainview()
         End If
-        previousque = ThreadCount
+        previousThreadCount = ThreadCount
 
         ' The statusbar 
         StatusBar1.Panels(1).Text = ThreadCount.ToString & " threads running."
