@@ -1,5 +1,5 @@
 Imports System.Data.OleDb
-Imports System.Net    ' WebClient
+Imports System.Net    ' WebRequest
 Imports System.Net.Sockets    'TCP
 
 Imports System.Threading
@@ -24,7 +24,6 @@ Public Class Form1
 
     End Sub
 
-    Private SqlConStr As String
     ''' <summary>
     ''' Set in Form1_Load and used by every query, so no database access can happen earlier. The
     ''' relative Data Source is resolved against the process working directory.
@@ -109,12 +108,6 @@ Public Class Form1
         ' Used to check the keyword search potential of a domain.
         ' The function loads the important part from the webpage and filter out the garbage untill it've got a certian numbers of deltions and only relevant info left.
 
-        ' Declare several vars 
-        Dim s As IO.Stream
-        Dim WC As New WebClient
-        Dim rgx As Regex
-        Dim sr As IO.StreamReader
-
         ' Fetch the html
         Dim htmlpage As String = GetPageHTML("http://inventory.overture.com/d/searchinventory/suggestion/?mkt=us&lang=en_US&term=" & url, 8)
         Dim filteredpage As String
@@ -164,10 +157,8 @@ Public Class Form1
                 (wresp.GetResponseStream _
                 , System.Text.Encoding.GetEncoding("utf-8") _
                 )
-            ' Save the stream to a var
-            Dim htmlstring = sr.ReadToEnd
             ' Return the html string
-            Return htmlstring
+            Return sr.ReadToEnd
         Catch ex As Exception
             ' Mast be a timeout error or something if reach here.
             Return ""
@@ -195,9 +186,9 @@ Public Class Form1
 
             ' Set the commands ready for the DB
             Dim connection As New OleDbConnection(connstring)
-            Dim command As New OleDbCommand(domain, connection)
+            Dim command As OleDbCommand
 
-            Dim r As Integer, intRet As Integer, Buffer() As Byte
+            Dim r As Integer, Buffer() As Byte
             Dim sServer As String = "whois.internic.net", nPort As Integer = 43
             ' A whois query is the bare name followed by CRLF, sent as ASCII to port 43.
             Dim sDomain As String = domain & vbCrLf, tcpClient As New TcpClient()
@@ -323,7 +314,7 @@ Public Class Form1
         If InvokeRequired Then Return Invoke(New Func(Of String)(AddressOf FetchFromQue))
         SyncLock ListView3
             If ListView3.Items.Count > 0 Then
-                domain = ListView3.Items(0).Text.ToString
+                domain = ListView3.Items(0).Text
                 ListView3.Items(0).Remove()
             Else
                 domain = ""
@@ -425,8 +416,8 @@ Public Class Form1
     ''' </summary>
     Private Sub CreateTypos(ByVal domain As String)
 
-        Dim name, tld, alteredhost, host As String
-        Dim counter, amount, t As Integer
+        Dim tld, alteredhost, host As String
+        Dim counter, t As Integer
         Dim possiblefaults(163, 1) As String
 
         ' the possibletypos array is used to hold chars that are simular to each other
@@ -1354,7 +1345,6 @@ Public Class Form1
     End Sub
 
     Private sortColumn2 As Integer = -1
-    Private sortColumn3 As Integer = -1
     Private Sub ListView2_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles ListView2.ColumnClick
 
         ' Same toggle rule as ListView1, tracked in sortColumn2.
@@ -1533,7 +1523,6 @@ Public Class Form1
         Dim command As New OleDbCommand("", connection)
 
         Dim sqlcommand As String
-        Dim overture As String
 
         Dim selecteditems As ListView.SelectedListViewItemCollection = ListView1.SelectedItems
         Dim i As Integer
@@ -1584,7 +1573,6 @@ Public Class Form1
         Dim command As New OleDbCommand("", connection)
 
         Dim sqlcommand As String
-        Dim overture As String
 
         Dim selecteditems As ListView.SelectedListViewItemCollection = ListView1.SelectedItems
         Dim i As Integer
